@@ -58,8 +58,13 @@ Public Class Form1Tests
         Assert.Equal(cursor, status.Cursor)
     End Sub
 
+    ' Raises a control's event as a click on it does.
+    Private Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {e})
+    End Sub
+
     Private Shared Sub ClickStatus(ByVal form As Form1)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form.Controls("lblStatus"), {EventArgs.Empty})
+        Raise(form.Controls("lblStatus"), "OnClick", EventArgs.Empty)
     End Sub
 
     <Fact>
@@ -151,5 +156,30 @@ Public Class Form1Tests
             Assert.Equal({"About: Tool created by Sam Placeholder" & vbCrLf & "Version: " & version},
                          MessagesOf(AddressOf form.Menu.MenuItems(0).MenuItems(1).PerformClick))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub WebPagesOpenInTheBrowser()
+        Dim log As String = Path.GetFullPath("browser.log")
+        File.Delete(log)
+        Environment.SetEnvironmentVariable("BROWSER", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/browser")))
+        Environment.SetEnvironmentVariable("BROWSER_LOG", log)
+        Using form As Form1 = Open()
+            CType(form.Controls("btnLaunchv5"), Button).PerformClick()
+            Dim website As LinkLabel = form.Controls("lnklblWebsite")
+            Raise(website, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(website.Links(0)))
+            form.Menu.MenuItems(0).MenuItems(0).PerformClick()
+        End Using
+        SetPolicy(Nothing, Nothing)
+        Using form As Form1 = Open()
+            CType(form.Controls("btnDownloadPatcher"), Button).PerformClick()
+        End Using
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do Until File.Exists(log) AndAlso File.ReadAllLines(log).Length >= 4 OrElse waited.Elapsed.TotalSeconds > 20
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.Equal({"http://updaterestore.example", "http://updaterestore.example/en/downloads/wurv5patchertool.htm",
+                      "http://updaterestore.example/en/supportindex.htm", "http://v5.updaterestore.example"},
+                     File.ReadAllLines(log).OrderBy(Function(url) url))
     End Sub
 End Class
