@@ -21,7 +21,7 @@ Public Class Form1
             Dim keyadd As String = "SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate"
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(keyadd, _
        False)
-            If Registry.LocalMachine.OpenSubKey(keyadd) Is Nothing Then
+            If regKey Is Nothing Then
                 lblWSUSRegistry.Text &= "False"
             Else
                 wuServer = regKey.GetValue("WUServer")
