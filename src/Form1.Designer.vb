@@ -23,9 +23,9 @@ Partial Class Form1
     Friend WithEvents lblWUWebDLLVer As System.Windows.Forms.Label
     Friend WithEvents lblWSUSRegistry As System.Windows.Forms.Label
     Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSupportCenter As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
     Friend WithEvents btnDownloadPatcher As System.Windows.Forms.Button
     Friend WithEvents lnklblWebsite As System.Windows.Forms.LinkLabel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -37,9 +37,9 @@ Partial Class Form1
         Me.lblWUWebDLLVer = New System.Windows.Forms.Label()
         Me.lblWSUSRegistry = New System.Windows.Forms.Label()
         Me.MainMenu1 = New System.Windows.Forms.MainMenu()
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem()
+        Me.mnuHelp = New System.Windows.Forms.MenuItem()
+        Me.mnuSupportCenter = New System.Windows.Forms.MenuItem()
+        Me.mnuAbout = New System.Windows.Forms.MenuItem()
         Me.btnDownloadPatcher = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -103,23 +103,23 @@ Partial Class Form1
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem1})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelp})
         '
-        'MenuItem1
+        'mnuHelp
         '
-        Me.MenuItem1.Index = 0
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2, Me.MenuItem3})
-        Me.MenuItem1.Text = "Help"
+        Me.mnuHelp.Index = 0
+        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSupportCenter, Me.mnuAbout})
+        Me.mnuHelp.Text = "Help"
         '
-        'MenuItem2
+        'mnuSupportCenter
         '
-        Me.MenuItem2.Index = 0
-        Me.MenuItem2.Text = "Support Center"
+        Me.mnuSupportCenter.Index = 0
+        Me.mnuSupportCenter.Text = "Support Center"
         '
-        'MenuItem3
+        'mnuAbout
         '
-        Me.MenuItem3.Index = 1
-        Me.MenuItem3.Text = "About"
+        Me.mnuAbout.Index = 1
+        Me.mnuAbout.Text = "About"
         '
         'btnDownloadPatcher
         '

@@ -80,11 +80,11 @@ System.Diagnostics.FileVersionInfo.GetVersionInfo(wuwebdllfile)
         lblStatus.Cursor = cursor
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuSupportCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupportCenter.Click
         Process.Start("http://updaterestore.example/en/supportindex.htm")
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         MsgBox("Tool created by Sam Placeholder" & vbCrLf & "Version: " & Application.ProductVersion, MsgBoxStyle.Information, "About")
     End Sub
 
