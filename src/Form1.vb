@@ -18,8 +18,8 @@ Public Class Form1
         ' Major version 5 covers Windows 2000 (5.0), XP (5.1) and Server 2003 (5.2); any other
         ' version shows a message and closes the form.
         If osVer.Major = 5 Then
-            Dim keyadd As String = "SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate"
-            Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(keyadd, _
+            Dim keyPath As String = "SOFTWARE\Policies\Microsoft\Windows\WindowsUpdate"
+            Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(keyPath, _
        False)
             If regKey Is Nothing Then
                 lblWSUSRegistry.Text &= "False"
